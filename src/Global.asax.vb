@@ -2,7 +2,7 @@ Imports Intelledox.Common.Web
 Imports Intelledox.Controller
 Imports System.Web.Security
 Imports Intelledox.QAWizard.Design
-Imports Microsoft.Practices.ServiceLocation
+Imports CommonServiceLocator
 Imports NLog
 Imports Intelledox.Common
 Imports Microsoft.Extensions.Configuration
@@ -15,7 +15,7 @@ Public Class Global_asax
         ' IoC provider.
 
         Dim kernel As New ServiceModule
-        Dim config = New ConfigurationBuilder()
+        Dim config = New Microsoft.Extensions.Configuration.ConfigurationBuilder()
 
         Dim cs = ConfigurationManager.ConnectionStrings("ConnectionString")
 
@@ -30,6 +30,7 @@ Public Class Global_asax
         kernel.BindSingleton(GetType(IConfigurationRoot), configurationRoot)
         Dim locator As BasicIocLocator = New BasicIocLocator(kernel)
         ServiceLocator.SetLocatorProvider(Function() locator)
+        kernel.BindSingleton(GetType(Intelledox.Core.WebContainer.WebContainerHost), New ServerContainerHost("ManagementPortal", locator))
 
         AuditLogger.SetupLogger()
 

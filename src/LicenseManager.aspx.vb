@@ -122,7 +122,7 @@ Public Class LicenseManager
         ' One call fills both counts by reference. It is skipped when both are unlimited, and a
         ' count left at 0 is never displayed.
         If Not license.HasUnlimitedAnonymousProjects OrElse Not license.HasUnlimitedInternalProjects Then
-            LicenseController.GetInUseProjectLicenseCount(m_BusinessUnitGuid, anonymousProjectCount, internalProjectCount)
+            LicenseController.GetInUseProjectLicenseCount(m_BusinessUnitGuid, internalProjectCount, anonymousProjectCount)
         End If
 
         If license.HasUnlimitedAnonymousProjects Then

@@ -1,10 +1,10 @@
 Imports System.Web.UI
 Imports System.Web.UI.HtmlControls
 Imports System.Web.UI.WebControls
-Imports Cybevex.Common
-Imports Cybevex.Controller
-Imports Cybevex.DataObjects
-Imports Cybevex.Model
+Imports Intelledox.Common
+Imports Intelledox.Controller
+Imports Intelledox.DataObjects
+Imports Intelledox.Model
 Imports Microsoft.Security.Application
 
 Public Class NewUser
@@ -65,7 +65,7 @@ Public Class NewUser
     End Sub
 
     Protected Sub btnSubmit_Click(sender As Object, e As EventArgs) Handles btnSubmit.Click
-        Dim adminUser = New User("", "")
+        Dim adminUser = New Intelledox.DataObjects.User("", "")
         Dim errCode As PasswordValidationError
 
         ' The validators run again on the server, so this holds even when client-side script is

@@ -16,7 +16,7 @@ Public Class ServerContainerHost
         _appName = applicationName
     End Sub
 
-    Public Overrides Function GetContainerDetails() As Core.WebContainer.ContainerDetails
+    Public Overrides Function GetContainerDetails() As ContainerDetails
         Dim result As New ContainerDetails
         result.CurrentApplication = _appName
         ' For example, EditTenant becomes "edittenant".

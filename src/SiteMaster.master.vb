@@ -33,6 +33,7 @@ Public Class SiteMaster
         'finished loading
         m_PageContext = pageContext
         m_PageContextDescription = description
+        Session("PageContext") = pageContext
     End Sub
 
     ''' <summary>

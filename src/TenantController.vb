@@ -217,7 +217,7 @@ Public Class TenantController
     Dim returnVal As UserCollection = New UserCollection()
     For Each user As User In UserController.GetUsers(businessUnitGuid)
       Dim up As New Intelledox.DataObjects.User("", "")
-      up.Load(user.UserId, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.UserGuid)
+      up.Load(user.UserGuid, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.UserGuid)
       If (up.Roles.IsAdmin AndAlso Not up.IsDisabled) Then
         returnVal.Add(user)
       End If

@@ -1,8 +1,8 @@
-Imports Cybevex.Common
+Imports Intelledox.Common
 ''' <summary>
 ''' Tenant list page, with links to create a tenant and to search tenant users.
 ''' </summary>
-Public Class Tenants
+Partial Public Class Tenants
     Inherits BasePage
 
     Protected WithEvents ScriptManager1 As Global.System.Web.UI.ScriptManager

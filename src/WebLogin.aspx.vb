@@ -1,8 +1,8 @@
 Imports System.Web
 Imports System.Web.Security
-Imports Cybevex.Controller
-Imports Cybevex.Model
-Imports Cybevex.Common
+Imports Intelledox.Controller
+Imports Intelledox.Model
+Imports Intelledox.Common
 Imports System.Web.UI
 
 ''' <summary>
@@ -101,7 +101,7 @@ Public Class WebLogin
             Return False
         End If
 
-        Return Cybevex.Controller.UserController.ConfirmPasswordMatch(userInfo, password)
+        Return Intelledox.Controller.UserController.ConfirmPasswordMatch(userInfo, password)
 
     End Function
 

@@ -3,4 +3,6 @@ Option Explicit On
 
 
 Partial Public Class tenantprovision
+
+    Protected WithEvents ScriptManager1 As Global.System.Web.UI.ScriptManager
 End Class

@@ -3,8 +3,8 @@ Imports Intelledox.Controller
 ''' <summary>
 ''' Page for managing tenants.
 ''' </summary>
-Public Class tenants
-    Inherits System.Web.UI.Page
+Partial Public Class tenants
+    Inherits BasePage
 
     ''' <summary>
     ''' The base pre-render runs first so the saved script-manager state includes anything
