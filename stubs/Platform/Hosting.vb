@@ -182,7 +182,8 @@ Namespace Microsoft.Security.Application
         End Sub
 
         Public Shared Function HtmlEncode(input As String) As String
-            Return System.Web.Security.AntiXss.AntiXssEncoder.HtmlEncode(input, False)
+            ' Mono's System.Web has no AntiXssEncoder; its HttpUtility encodes the same characters.
+            Return System.Web.HttpUtility.HtmlEncode(input)
         End Function
     End Class
 
