@@ -15,8 +15,8 @@ if [ ${#need[@]} -gt 0 ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
 
-dotnet build "$SRC/ManagementPortal.vbproj" -nologo -v q
-dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q -o "$RUN/sqlserver"
+dotnet build "$SRC/ManagementPortal.vbproj" -nologo -v q -clp:ErrorsOnly
+dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q -clp:ErrorsOnly -o "$RUN/sqlserver"
 
 # PostgreSQL, with the portal's role and database.
 PG_VERSION=$(ls /etc/postgresql | sort -V | tail -n 1)
