@@ -72,9 +72,9 @@ Public Class Portal
         Return fields
     End Function
 
-    ''' <summary>The full name of the control whose ID is id (its name ends with $id).</summary>
+    ''' <summary>The full name of the control whose ID is id (its name, or its postback target, ends with $id).</summary>
     Public Function FieldName(id As String) As String
-        Dim m = Regex.Match(Html, "name=""((?:[\w$]*\$)?" & Regex.Escape(id) & ")""")
+        Dim m = Regex.Match(Html, "(?:name=""|__doPostBack\((?:'|&#39;))((?:[\w$]*\$)?" & Regex.Escape(id) & ")(?:""|'|&#39;)")
         Assert.True(m.Success, "No control " & id & " on " & Url)
         Return m.Groups(1).Value
     End Function
