@@ -13,6 +13,7 @@
     </script>
 </asp:Content>
 <asp:Content ContentPlaceHolderID="Content" runat="server">
+    <asp:ScriptManager runat="server" />
     <div id="msg" runat="server"></div>
     <asp:HiddenField ID="hidTab" runat="server" ClientIDMode="Static" Value="tabGeneral" />
     <asp:HiddenField ID="hidTabPage" runat="server" ClientIDMode="Static" Value="pageGeneral" />
