@@ -11,9 +11,9 @@ Public Class ImportTemplates
         msg.Visible = False
         ' The ID query value must be a GUID string; otherwise the Guid constructor throws.
         m_BusinessUnitGuid = New Guid(Request.QueryString("ID"))
-        BindProjects()
 
         If Not Page.IsPostBack Then
+            BindProjects()
             lstSampleProjects.Style.Add("min-width", "400px")
             ' This runs after BindProjects so the list's item count is known.
             SetListBoxHeight()
