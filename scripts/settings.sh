@@ -9,4 +9,3 @@ SQL_PORT="${SQL_PORT:-14330}"
 PG_PORT="${PG_PORT:-5432}"
 PORTAL_DB="${PORTAL_DB:-portal}"
 PG_CONNECTION="Host=127.0.0.1;Port=$PG_PORT;Username=portal;Password=portal;Database=$PORTAL_DB"
-export MONO_IOMAP=all
