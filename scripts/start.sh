@@ -20,7 +20,10 @@ dotnet build "$ROOT/stubs/SqlServer/SqlServer.vbproj" -nologo -v q -clp:ErrorsOn
 
 # PostgreSQL, with the portal's role and database.
 PG_VERSION=$(ls /etc/postgresql | sort -V | tail -n 1)
-pg_ctlcluster "$PG_VERSION" main status >/dev/null 2>&1 || pg_ctlcluster "$PG_VERSION" main start
+if ! pg_ctlcluster "$PG_VERSION" main status >/dev/null 2>&1; then
+  pg_ctlcluster "$PG_VERSION" main start
+  head -n 1 "/var/lib/postgresql/$PG_VERSION/main/postmaster.pid" >"$RUN/postgresql.pid"
+fi
 psql_admin() { runuser -u postgres -- psql -p "$PG_PORT" -v ON_ERROR_STOP=1 -qtA "$@"; }
 [ -n "$(psql_admin -c "SELECT 1 FROM pg_roles WHERE rolname = 'portal'")" ] || psql_admin -c "CREATE ROLE portal LOGIN PASSWORD 'portal'"
 if [ "${FRESH_DB:-0}" = 1 ]; then psql_admin -c "DROP DATABASE IF EXISTS $PORTAL_DB"; fi
