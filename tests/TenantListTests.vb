@@ -22,7 +22,8 @@ Public Class TenantListTests
         Dim ascending = TenantNames(browser)
         Assert.Equal(ascending.OrderBy(Function(n) n, StringComparer.CurrentCultureIgnoreCase), ascending)
         browser.Post(Nothing, eventTarget:="grdTenants", eventArgument:="Sort$Name")
-        Assert.Equal(Enumerable.Reverse(ascending), TenantNames(browser))
+        ' Tests running beside this one may add tenants between the two requests.
+        Assert.Equal(Enumerable.Reverse(ascending), TenantNames(browser).Where(Function(n) ascending.Contains(n)))
 
         browser.Post("btnShowHideTenants")
         Assert.Contains("value=""Show deactivated""", browser.Html)
