@@ -36,9 +36,9 @@ Namespace Intelledox.DataObjects
         Public Property IsDisabled As Boolean
         Public Property Roles As New UserRoles
 
+        ''' <summary>The portal makes every user empty, as New User("", ""), then loads or fills it.</summary>
         Public Sub New(username As String, password As String)
             Me.Username = username
-            If Not String.IsNullOrEmpty(password) Then Me.Password = password
         End Sub
 
         ''' <summary>Set with plain text; reads back as the salted format-4 hash.</summary>

@@ -177,6 +177,5 @@ Namespace Intelledox.Model.ImportSettings
     Public Class ProjectDetail
         Public Property SourceProjectGuid As Guid
         Public Property DestinationProjectGuid As Guid
-        Public Property Name As String = ""
     End Class
 End Namespace
