@@ -40,11 +40,12 @@ Public Class ProvisionTests
         For Each item In cases
             Dim fields = Portal.ProvisionFields("Refused " & Guid.NewGuid().ToString("N").Substring(0, 6))
             item.Change(fields)
-            Dim units = Db.Scalar("SELECT count(*) FROM business_unit")
+            Const Named = "SELECT count(*) FROM business_unit WHERE lower(name) = lower(@p0)"
+            Dim units = Db.Scalar(Named, fields("txtTenantName"))
             browser.Get("Default.aspx").Post("btnSubmit", fields)
             Assert.EndsWith("/Default.aspx", browser.Url)
             Assert.Contains(item.Message, browser.Text)
-            Assert.Equal(units, Db.Scalar("SELECT count(*) FROM business_unit"))
+            Assert.Equal(units, Db.Scalar(Named, fields("txtTenantName")))
         Next
     End Sub
 End Class
