@@ -50,6 +50,7 @@ Public Class Global_asax
                 ' check whether user has been logged out as a result of a concurrent login by the same user
                 If UserSessionController.SessionLoggedOut(s.Value) Then
                     Response.StatusCode = 401
+                    Context.User = New System.Security.Principal.GenericPrincipal(New System.Security.Principal.GenericIdentity(""), Nothing)
                 End If
 
             End If

@@ -42,7 +42,7 @@ Public Class SearchTenantUsers
 
     Private Sub GetEmails()
         ' Every item value is a GUID string, as the Guid parse requires.
-        txtAdminList.Value = Microsoft.Security.Application.Encoder.HtmlEncode(TenantController.GetFormattedTenantAdminEmails(New Guid(lstTenants.SelectedValue)))
+        txtAdminList.Value = TenantController.GetFormattedTenantAdminEmails(New Guid(lstTenants.SelectedValue))
     End Sub
     Protected Sub btnBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBack.Click
         Response.Redirect("Tenants.aspx")

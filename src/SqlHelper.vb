@@ -12,14 +12,20 @@ Public NotInheritable Class SqlHelper
         Dim cConn As SqlConnection = New SqlConnection(ConnectionString)
         cConn.Open()
 
-        Dim comm As SqlCommand = New SqlCommand(Procedure, cConn)
-        Dim par As SqlParameter
-        ' Every argument must be a SqlParameter; anything else fails the cast here.
-        For Each par In ParameterValues
-            comm.Parameters.Add(par)
-        Next
+        Try
+            Dim comm As SqlCommand = New SqlCommand(Procedure, cConn)
+            Dim par As SqlParameter
+            ' Every argument must be a SqlParameter; anything else fails the cast here.
+            For Each par In ParameterValues
+                comm.Parameters.Add(par)
+            Next
 
-        Return comm.ExecuteReader(CommandBehavior.CloseConnection)
+            Return comm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            ' No reader owns the connection yet, so it is closed here.
+            cConn.Close()
+            Throw
+        End Try
     End Function
 
     Public Shared Sub ExecuteNonQuery(ConnectionString As String, Procedure As String, ParamArray ParameterValues() As Object)
@@ -27,14 +33,17 @@ Public NotInheritable Class SqlHelper
         Dim cConn As SqlConnection = New SqlConnection(ConnectionString)
         cConn.Open()
 
-        Dim comm As SqlCommand = New SqlCommand(Procedure, cConn)
-        Dim par As SqlParameter
-        For Each par In ParameterValues
-            comm.Parameters.Add(par)
-        Next
+        Try
+            Dim comm As SqlCommand = New SqlCommand(Procedure, cConn)
+            Dim par As SqlParameter
+            For Each par In ParameterValues
+                comm.Parameters.Add(par)
+            Next
 
-        comm.ExecuteNonQuery()
-        cConn.Close()
+            comm.ExecuteNonQuery()
+        Finally
+            cConn.Close()
+        End Try
     End Sub
 
 End Class

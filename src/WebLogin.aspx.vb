@@ -106,6 +106,7 @@ Public Class WebLogin
     End Function
 
     Private Sub btnChange_Click(sender As Object, e As EventArgs) Handles btnChange.Click
+        If Not Page.IsValid Then Return
         ' The username is read again from the textbox, which keeps its text across the postback.
         ' The checks make sure the account still needs a change and matches the user already
         ' signed in.

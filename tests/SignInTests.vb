@@ -11,6 +11,12 @@ Public Class SignInTests
         Dim username = Portal.NewAdmin()
         Dim browser = New Portal().SignIn(username, Portal.FirstPassword)
         Assert.Contains("Required Password Change", browser.Text)
+        ' Posted as a browser without script does, so only the server checks the two fields.
+        For Each refused In {ChangeFields(""), New Dictionary(Of String, String) From {{"txtChangePassword1", "Changed-Pass-9"}, {"txtChangePassword2", "Other-Pass-9"}}}
+            browser.Post("btnChange", refused)
+            Assert.Contains("Required Password Change", browser.Text)
+            Assert.Equal(True, Db.Scalar("SELECT change_password FROM mt_admin_user WHERE username = @p0", username))
+        Next
         browser.Post("btnChange", ChangeFields("Changed-Pass-9"))
         Assert.EndsWith("/Tenants.aspx", browser.Url)
         Assert.Equal(False, Db.Scalar("SELECT change_password FROM mt_admin_user WHERE username = @p0", username))
@@ -47,10 +53,14 @@ Public Class SignInTests
 
         Dim cookie = fresh.Cookies.GetCookies(New Uri(Portal.BaseUrl)).First(Function(c) c.Name.EndsWith("AUTH"))
         fresh.Get("Logout.aspx")
-        Assert.Equal(1L, Db.Scalar("SELECT count(*) FROM audit_log WHERE user_name = @p0 AND message = 'MTMP - Logout User'", username))
+        Const LogoutsOf = "SELECT count(*) FROM audit_log WHERE user_name = @p0 AND message = 'MTMP - Logout User'"
+        Assert.Equal(1L, Db.Scalar(LogoutsOf, username))
 
         Dim replay As New Portal()
         replay.Cookies.Add(New Uri(Portal.BaseUrl), New Cookie(cookie.Name, cookie.Value))
+        ' The old cookie must not run a page's action either; signing out again would be audited.
+        replay.Get("Logout.aspx")
+        Assert.Equal(1L, Db.Scalar(LogoutsOf, username))
         replay.Get("Tenants.aspx")
         Assert.StartsWith("/WebLogin.aspx", replay.Url)
         Assert.Equal(HttpStatusCode.OK, browser.Get("Tenants.aspx").Status)

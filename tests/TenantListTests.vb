@@ -6,6 +6,11 @@ Public Class TenantListTests
         Return Regex.Matches(browser.Html, "TenantEdit\.aspx\?ID=[0-9a-f-]{36}"">([^<]*)</a>").Select(Function(m) m.Groups(1).Value).ToList()
     End Function
 
+    ''' <summary>The text area's addresses as a browser shows them.</summary>
+    Private Shared Function AdminList(browser As Portal) As String
+        Return Net.WebUtility.HtmlDecode(Regex.Match(browser.Html, "<textarea[^>]*>([^<]*)</textarea>").Groups(1).Value)
+    End Function
+
     <Fact>
     Public Sub ListShowsTenantsSortsAndTogglesDeactivated()
         Dim browser = Portal.SignedIn()
@@ -38,17 +43,18 @@ Public Class TenantListTests
         Dim browser = Portal.SignedIn()
         Dim first = browser.Provision()
         Dim second = browser.Provision()
+        Db.Execute("UPDATE app_user SET email = 'o''neil.' || email WHERE business_unit_guid = @p0", first.Guid)
         Dim firstEmail = CStr(Db.Scalar("SELECT email FROM app_user WHERE business_unit_guid = @p0", first.Guid))
         Dim secondEmail = CStr(Db.Scalar("SELECT email FROM app_user WHERE business_unit_guid = @p0", second.Guid))
 
         browser.Get("SearchTenantUsers.aspx")
-        Dim all = Regex.Match(browser.Html, "<textarea[^>]*>([^<]*)</textarea>").Groups(1).Value
+        Dim all = AdminList(browser)
         Assert.Contains(firstEmail & "; ", all & "; ")
         Assert.Contains(secondEmail, all)
         Assert.Matches("<option selected=""selected"" value=""00000000-0000-0000-0000-000000000000"">All</option>", browser.Html)
 
         browser.Post("btnGetEmails", New Dictionary(Of String, String) From {{"lstTenants", first.Guid.ToString()}})
-        Assert.Equal(firstEmail, Regex.Match(browser.Html, "<textarea[^>]*>([^<]*)</textarea>").Groups(1).Value)
+        Assert.Equal(firstEmail, AdminList(browser))
     End Sub
 
     <Fact>
