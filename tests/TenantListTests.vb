@@ -8,7 +8,7 @@ Public Class TenantListTests
 
     ''' <summary>The text area's addresses as a browser shows them.</summary>
     Private Shared Function AdminList(browser As Portal) As String
-        Return Net.WebUtility.HtmlDecode(Regex.Match(browser.Html, "<textarea[^>]*>([^<]*)</textarea>").Groups(1).Value)
+        Return browser.FormFields()(browser.FieldName("txtAdminList"))
     End Function
 
     <Fact>
