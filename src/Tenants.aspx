@@ -1,4 +1,4 @@
-<%@ Page MasterPageFile="~/SiteMaster.master" Inherits="ManagementPortal.tenants" %>
+<%@ Page MasterPageFile="~/SiteMaster.master" Inherits="ManagementPortal.Tenants" %>
 <asp:Content ContentPlaceHolderID="Content" runat="server">
     <asp:ScriptManager ID="ScriptManager1" runat="server" />
     <p>

@@ -3,7 +3,7 @@ Imports Intelledox.Controller
 ''' <summary>
 ''' Page for managing tenants.
 ''' </summary>
-Partial Public Class tenants
+Partial Public Class Tenants
     Inherits BasePage
 
     ''' <summary>

@@ -2,5 +2,5 @@ Option Strict On
 Option Explicit On
 
 
-Partial Public Class tenants
+Partial Public Class Tenants
 End Class
