@@ -43,12 +43,12 @@ Public Class Global_asax
 
         If Request.IsAuthenticated Then
 
-            Dim s As HttpCookie = HttpContext.Current.Request.Cookies(FormsAuthentication.FormsCookieName)
+            Dim authCookie As HttpCookie = HttpContext.Current.Request.Cookies(FormsAuthentication.FormsCookieName)
 
-            If Not s Is Nothing Then
+            If Not authCookie Is Nothing Then
 
                 ' check whether user has been logged out as a result of a concurrent login by the same user
-                If UserSessionController.SessionLoggedOut(s.Value) Then
+                If UserSessionController.SessionLoggedOut(authCookie.Value) Then
                     Response.StatusCode = 401
                     Context.User = New System.Security.Principal.GenericPrincipal(New System.Security.Principal.GenericIdentity(""), Nothing)
                 End If

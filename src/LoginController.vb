@@ -7,22 +7,22 @@ Public Class LoginController
     ''' Returns Nothing when no user matches; only the first row is read.
     ''' </summary>
     Public Shared Function FindUserByUsername(username As String) As User
-        Dim tenant As User = Nothing
+        Dim userInfo As User = Nothing
 
         Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spMultiTenantAdmin_UserByUsername @Username", New SqlParameter("@Username", username))
             If reader.Read() Then
-                tenant = New User()
-                tenant.UserGuid = New Guid(reader("UserGuid").ToString())
-                tenant.Username = reader("Username").ToString()
-                tenant.Password = reader("PwdHash").ToString()
-                tenant.PasswordSalt = reader("PwdSalt").ToString()
-                tenant.PasswordFormat = reader("PwdFormat")
-                tenant.ChangePassword = reader("ChangePassword")
-                tenant.IsDisabled = reader("Disabled")
+                userInfo = New User()
+                userInfo.UserGuid = New Guid(reader("UserGuid").ToString())
+                userInfo.Username = reader("Username").ToString()
+                userInfo.Password = reader("PwdHash").ToString()
+                userInfo.PasswordSalt = reader("PwdSalt").ToString()
+                userInfo.PasswordFormat = reader("PwdFormat")
+                userInfo.ChangePassword = reader("ChangePassword")
+                userInfo.IsDisabled = reader("Disabled")
             End If
         End Using
 
-        Return tenant
+        Return userInfo
     End Function
 
     ''' <summary>
@@ -30,17 +30,17 @@ Public Class LoginController
     ''' result cannot feed UpdateUser or a login check.
     ''' </summary>
     Public Shared Function FindUserByUserGuid(userGuid As Guid) As User
-        Dim tenant As User = Nothing
+        Dim userInfo As User = Nothing
 
         Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spMultiTenantAdmin_UserByUserGuid @UserGuid", New SqlParameter("@UserGuid", userGuid))
             If reader.Read() Then
-                tenant = New User()
-                tenant.UserGuid = New Guid(reader("UserGuid").ToString())
-                tenant.Username = reader("Username").ToString()
+                userInfo = New User()
+                userInfo.UserGuid = New Guid(reader("UserGuid").ToString())
+                userInfo.Username = reader("Username").ToString()
             End If
         End Using
 
-        Return tenant
+        Return userInfo
     End Function
 
     ''' <summary>

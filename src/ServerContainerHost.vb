@@ -30,11 +30,11 @@ Public Class ServerContainerHost
     Public Overrides ReadOnly Property CurrentIdentity As IIdentity
         Get
             Dim result As IIdentity = Nothing
-            Dim ntPrincipal As ClaimsPrincipal = ClaimsPrincipal.Current
+            Dim principal As ClaimsPrincipal = ClaimsPrincipal.Current
             ' Anonymous or missing principals yield Nothing rather than an unauthenticated
             ' identity.
-            If (ntPrincipal IsNot Nothing AndAlso ntPrincipal.Identity.IsAuthenticated) Then
-                result = ntPrincipal.Identity
+            If (principal IsNot Nothing AndAlso principal.Identity.IsAuthenticated) Then
+                result = principal.Identity
             End If
             Return result
         End Get

@@ -77,8 +77,7 @@ Public Class TenantController
     ' Only a value equal to the ShowDeactivated text, ignoring case, filters the list; any other
     ' value keeps all business units.
     If (String.Equals(unUsedStatus, Resources.Strings.ShowDeactivated, StringComparison.OrdinalIgnoreCase)) Then
-      ' MatchingBUFound keeps units whose Disabled flag is False.
-      lstBusinessUnits = lstBusinessUnits.FindAll(AddressOf MatchingBUFound)
+      lstBusinessUnits = lstBusinessUnits.FindAll(AddressOf IsActiveBusinessUnit)
     End If
 
     For Each aBusinessUnit As BusinessUnit In lstBusinessUnits
@@ -127,7 +126,7 @@ Public Class TenantController
     Return listTenants
   End Function
 
-  Private Shared Function MatchingBUFound(ByVal value As BusinessUnit) As Boolean
+  Private Shared Function IsActiveBusinessUnit(ByVal value As BusinessUnit) As Boolean
     Return (value.Disabled = False)
   End Function
 
@@ -151,11 +150,11 @@ Public Class TenantController
     End Select
   End Function
   ''' <summary>
-  ''' message is compared with the PasswordValidation codes. The history and length texts pull the
+  ''' errorCode is compared with the PasswordValidation codes. The history and length texts pull the
   ''' current limits for that business unit, and an unknown code gets the generic text.
   ''' </summary>
-  Public Shared Function PasswordValidationErrorString(message As String, businessUnitGuid As Guid)
-    Select Case message
+  Public Shared Function PasswordValidationErrorString(errorCode As String, businessUnitGuid As Guid)
+    Select Case errorCode
       Case PasswordValidation.PreviousPasswords
         Return String.Format(Resources.Strings.PasswordValidation_History, GlobalOptionsController.GetPasswordHistoryCount(businessUnitGuid, False))
       Case PasswordValidation.PasswordLength
@@ -175,11 +174,11 @@ Public Class TenantController
     Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spTenant_GetExistingProjectListByBu @BusinessUnitGuid",
         New SqlParameter("@BusinessUnitGuid", businessUnitGuid))
       While (reader.Read() = True)
-        Dim projectDetail As New Project()
-        projectDetail.ProjectGuid = New Guid(reader("Template_Guid").ToString())
-        projectDetail.Name = reader("Template_Name")
+        Dim project As New Project()
+        project.ProjectGuid = New Guid(reader("Template_Guid").ToString())
+        project.Name = reader("Template_Name")
 
-        returnVal.Add(projectDetail)
+        returnVal.Add(project)
       End While
     End Using
 
@@ -196,11 +195,11 @@ Public Class TenantController
         ' Consecutive rows with the same Template_Guid add one entry. This relies on rows arriving
         ' grouped by template, and it keeps the group guid of the first row.
         If (New Guid(reader("Template_Guid").ToString()) <> previousTemplateGuid) Then
-          Dim projectDetail As New ProjectGroup()
-          projectDetail.ContentGuid = New Guid(reader("Template_Guid").ToString())
-          projectDetail.Name = reader("Template_Name")
-          projectDetail.ProjectGroupGuid = New Guid(reader("Template_Group_Guid").ToString())
-          returnVal.Add(projectDetail)
+          Dim projectGroup As New ProjectGroup()
+          projectGroup.ContentGuid = New Guid(reader("Template_Guid").ToString())
+          projectGroup.Name = reader("Template_Name")
+          projectGroup.ProjectGroupGuid = New Guid(reader("Template_Group_Guid").ToString())
+          returnVal.Add(projectGroup)
 
           previousTemplateGuid = New Guid(reader("Template_Guid").ToString())
         End If
@@ -216,9 +215,9 @@ Public Class TenantController
   Public Shared Function GetAdminUsers(ByVal businessUnitGuid As Guid) As UserCollection
     Dim returnVal As UserCollection = New UserCollection()
     For Each user As User In UserController.GetUsers(businessUnitGuid)
-      Dim up As New Intelledox.DataObjects.User("", "")
-      up.Load(user.UserGuid, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.UserGuid)
-      If (up.Roles.IsAdmin AndAlso Not up.IsDisabled) Then
+      Dim loadedUser As New Intelledox.DataObjects.User("", "")
+      loadedUser.Load(user.UserGuid, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.UserGuid)
+      If (loadedUser.Roles.IsAdmin AndAlso Not loadedUser.IsDisabled) Then
         returnVal.Add(user)
       End If
     Next

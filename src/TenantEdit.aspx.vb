@@ -137,7 +137,7 @@ Public Class TenantEdit
     End Sub
 
     Protected Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        Dim tName As String = BusinessUnitController.GetBusinessUnit(m_BusinessUnitGuid).Name
+        Dim oldTenantName As String = BusinessUnitController.GetBusinessUnit(m_BusinessUnitGuid).Name
         Dim logName As String = ""
 
         businessUnitSkin.BusinessUnitGuid = m_BusinessUnitGuid
@@ -160,14 +160,14 @@ Public Class TenantEdit
 
         ' The trimmed name is checked for uniqueness only when it differs from the stored one. The
         ' old name is then appended to the audit entry.
-        If Not String.Equals(tName, txtTenantName.Text.Trim) Then
+        If Not String.Equals(oldTenantName, txtTenantName.Text.Trim) Then
             If TenantController.MatchingTenantFound(m_BusinessUnitGuid, txtTenantName.Text.Trim()) Then
                 DisplayMessage(String.Format(ManagementPortal.Resources.Strings.MsgTenantInUse, txtTenantName.Text.Trim), True)
                 ' Returns without redirecting, so the warning shows and the typed values stay in
                 ' the form.
                 Return
             Else
-                logName = " | Old Tenant Name: " & tName
+                logName = " | Old Tenant Name: " & oldTenantName
             End If
 
         End If
