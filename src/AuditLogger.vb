@@ -32,7 +32,7 @@ Public Class AuditLogger
         ' Needs a current HTTP request whose identity name is a GUID. Any other name makes the
         ' Guid constructor throw.
         Dim adminGuid As Guid = New Guid(System.Web.HttpContext.Current.User.Identity.Name)
-        Dim eventInfo As New LogEventInfo(LogLevel.[Info], "", message)
+        Dim eventInfo As New LogEventInfo(LogLevel.Info, "", message)
         eventInfo.Properties.Item("dateCreatedUtc") = DateTime.UtcNow
         eventInfo.Properties.Item("ipAddress") = System.Web.HttpContext.Current.Request.ServerVariables("REMOTE_ADDR")
         eventInfo.Properties.Item("userGuid") = adminGuid
@@ -56,7 +56,7 @@ Public Class AuditLogger
             Return
         End If
 
-        Dim eventInfo As New LogEventInfo(LogLevel.[Info], "", message)
+        Dim eventInfo As New LogEventInfo(LogLevel.Info, "", message)
         eventInfo.Properties.Item("dateCreatedUtc") = DateTime.UtcNow
         eventInfo.Properties.Item("ipAddress") = ipaddress
         eventInfo.Properties.Item("userGuid") = userGuid

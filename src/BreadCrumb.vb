@@ -8,9 +8,9 @@ Public Class BreadCrumb
     Private ReadOnly Property Description() As String
         Get
             ' An empty description is looked up once in resources and cached in the field.
-            If m_Description.Length = 0 = True Then
+            If m_Description.Length = 0 Then
                 m_Description = Resources.Strings.ResourceManager.GetString([Enum].GetName(GetType(PageContexts), m_PageContext))
-                If m_Description Is Nothing = True Then
+                If m_Description Is Nothing Then
                     ' With no resource entry, the enum name is shown in brackets.
                     m_Description = "[" & [Enum].GetName(GetType(PageContexts), m_PageContext) & "]"
                 End If
@@ -33,7 +33,7 @@ Public Class BreadCrumb
             m_URL = url
             m_Description = description
             m_NextBreadCrumb = Nothing
-        ElseIf Me.m_NextBreadCrumb Is Nothing = False Then
+        ElseIf Me.m_NextBreadCrumb IsNot Nothing Then
             Me.m_NextBreadCrumb.InsertBreadCrumb(pageContext, url, description)
         Else
             m_NextBreadCrumb = New BreadCrumb(pageContext, url, description)

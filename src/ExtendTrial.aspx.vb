@@ -40,7 +40,7 @@ Public Class ExtendTrial
             startDate = license.ExpiryDateUtc
         End If
 
-        Dim newlicence = TenantController.AddTrialLicenses(m_BusinessUnitGuid, startDate)
+        TenantController.AddTrialLicenses(m_BusinessUnitGuid, startDate)
         Intelledox.Controller.BusinessUnitController.IncrementTracker(m_BusinessUnitGuid)
 
         AuditLogger.LogEvent("MTMP - Extend Trial Licences", "Business Unit Guid: " & m_BusinessUnitGuid.ToString & " | Performed By: " & txtPerformedBy.Text & " | Reason: " & txtReason.Text)

@@ -64,7 +64,7 @@ Public Class ImportTemplates
             End If
         Next
 
-        If requiresFolder = True Then
+        If requiresFolder Then
             Dim projectGroupGuid As New Guid
             Dim groupName As String = ""
             For Each item In Intelledox.Controller.GroupController.GetGroups(m_BusinessUnitGuid)
@@ -140,7 +140,7 @@ Public Class ImportTemplates
 
             Intelledox.Controller.ProjectController.ExportProjectToStream(defaultUnit.BusinessUnitGuid, project.ContentGuid, "0", defaultUnit.TenantKey, fsDefault)
 
-            Dim projectDetails As New List(Of Intelledox.Model.ImportSettings.ProjectDetail)()
+            Dim projectDetails As List(Of Intelledox.Model.ImportSettings.ProjectDetail)
             ' CopyTo reads from the current position, so the stream is rewound after the export
             ' wrote to it. fsDefault stays intact for ToArray below.
             fsDefault.Position = 0

@@ -110,10 +110,8 @@ Public Class SiteMaster
             breadCrumb.InsertBreadCrumb(pageContext, Request.RawUrl, pageContextDescription)
         End If
 
-        Dim path As String = breadCrumb.PathAsHTML()
-
         ' InnerHtml is written without encoding, so PathAsHTML output goes out as markup.
-        BreadCrumbs.InnerHtml = path
+        BreadCrumbs.InnerHtml = breadCrumb.PathAsHTML()
     End Sub
 
 

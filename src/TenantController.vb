@@ -127,7 +127,7 @@ Public Class TenantController
   End Function
 
   Private Shared Function IsActiveBusinessUnit(ByVal value As BusinessUnit) As Boolean
-    Return (value.Disabled = False)
+    Return Not value.Disabled
   End Function
 
   ''' <summary>
@@ -173,7 +173,7 @@ Public Class TenantController
 
     Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spTenant_GetExistingProjectListByBu @BusinessUnitGuid",
         New SqlParameter("@BusinessUnitGuid", businessUnitGuid))
-      While (reader.Read() = True)
+      While reader.Read()
         Dim project As New Project()
         project.ProjectGuid = New Guid(reader("Template_Guid").ToString())
         project.Name = reader("Template_Name")
@@ -191,7 +191,7 @@ Public Class TenantController
     Dim previousTemplateGuid As Guid = Guid.Empty
     Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spTenant_GetDefaultPublishedProjectList @BusinessUnitGuid",
         New SqlParameter("@BusinessUnitGuid", businessUnitGuid))
-      While (reader.Read() = True)
+      While reader.Read()
         ' Consecutive rows with the same Template_Guid add one entry. This relies on rows arriving
         ' grouped by template, and it keeps the group guid of the first row.
         If (New Guid(reader("Template_Guid").ToString()) <> previousTemplateGuid) Then
@@ -236,7 +236,7 @@ Public Class TenantController
     Using reader As SqlDataReader = SqlHelper.ExecuteReader(ApplicationSettings.ConnPortal(), "EXEC spTenant_GetEmails @BusinessUnitGuid",
                                                                                                                New SqlParameter("@BusinessUnitGuid", IIf(businessUnitGuid = Guid.Empty, DBNull.Value, businessUnitGuid)))
 
-      While (reader.Read() = True)
+      While reader.Read()
         tenantAddresses.AppendFormat("{0}; ", reader("Email_Address").ToString())
       End While
 

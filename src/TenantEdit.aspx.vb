@@ -214,7 +214,7 @@ Public Class TenantEdit
         Dim usr As New Intelledox.DataObjects.User("", "")
 
         ' The selected value is the admin's UserId, which is loaded as the primary key.
-        usr.load(lstUsername.SelectedValue, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.IDType_PrimaryKey)
+        usr.Load(lstUsername.SelectedValue, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.IDType_PrimaryKey)
         usr.IsDisabled = True
         usr.Update()
         AuditLogger.LogEvent("MTMP - Disable Tenant Admin", "Business Unit Guid: " & m_BusinessUnitGuid.ToString() & " | Tenant Name: " & txtTenantName.Text.Trim() & " | Tenant Admin User Guid: " & usr.UserGuid.ToString() & " | Tenant Admin Username: " & usr.Username)
@@ -250,11 +250,11 @@ Public Class TenantEdit
 
         Dim usr As New Intelledox.DataObjects.User("", "")
 
-        usr.load(lstUsername.SelectedValue, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.IDType_PrimaryKey)
+        usr.Load(lstUsername.SelectedValue, Intelledox.DataObjects.DataMemberBase.IDTypeEnum.IDType_PrimaryKey)
         usr.Password = txtPassword.Text.Trim()
         Dim ValidationError As PasswordValidationError = Nothing
         ' If validation fails, the method exits before Update, so the loaded user is not saved.
-        If usr.ValidatePasswordAgainstSecuritySettings(txtPassword.Text.Trim(), usr.Password, ValidationError) = False Then
+        If Not usr.ValidatePasswordAgainstSecuritySettings(txtPassword.Text.Trim(), usr.Password, ValidationError) Then
             DisplayMessage(TenantController.PasswordValidationErrorString(ValidationError, m_BusinessUnitGuid), True)
             Exit Sub
         End If

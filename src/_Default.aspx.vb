@@ -33,7 +33,6 @@ Partial Public Class _Default
         Dim tenantId As Guid = Guid.NewGuid
         Dim tenantName As String
         Dim newAdmin As New User
-        Dim password As Byte() = {}
 
         If Page.IsValid Then
             tenantName = txtTenantName.Text.Trim
@@ -63,7 +62,7 @@ Partial Public Class _Default
 
                 AuditLogger.LogEvent("MTMP - Provision Tenant", "Business Unit Guid: " & tenantId.ToString() & " | Tenant Name: " & tenantName & " | Tenant Admin User Guid: " & newAdmin.UserGuid.ToString & " | Tenant Admin Username: " & newAdmin.Username)
                 Dim startDate As DateTime = System.DateTime.UtcNow
-                Dim trialLicense As License = CType(TenantController.AddTrialLicenses(tenantId, startDate), License)
+                TenantController.AddTrialLicenses(tenantId, startDate)
                 AuditLogger.LogEvent("MTMP - Add Trial Licenses", "Business Unit Guid: " & tenantId.ToString() & " | Tenant Name: " & tenantName)
                 Response.Redirect(String.Format("LicenseManager.aspx?ID={0}&Source=Provision", tenantId))
             End If
