@@ -46,13 +46,13 @@ Public Class TenantController
 
   Public Shared Function MatchingTenantFound(businessUnitGuid As Guid, tenantName As String) As Boolean
     ' The name match ignores case and skips the tenant with the given guid, so keeping a tenant's
-    ' own name is not a clash. If nothing matches, the loop ends and the function returns False by
-    ' default.
+    ' own name is not a clash.
     For Each bu In BusinessUnitController.GetBusinessUnits()
       If (String.Compare(bu.Name, tenantName, True) = 0 AndAlso bu.BusinessUnitGuid <> businessUnitGuid) Then
         Return True
       End If
     Next
+    Return False
   End Function
 
   Public Shared Sub UpdateTenant(businessUnitGuid As Guid, tenantName As String, tenantType As TenantType)
