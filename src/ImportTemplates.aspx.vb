@@ -140,12 +140,11 @@ Public Class ImportTemplates
 
             Intelledox.Controller.ProjectController.ExportProjectToStream(defaultUnit.BusinessUnitGuid, project.ContentGuid, "0", defaultUnit.TenantKey, fsDefault)
 
-            Dim projectDetails As List(Of Intelledox.Model.ImportSettings.ProjectDetail)
             ' CopyTo reads from the current position, so the stream is rewound after the export
             ' wrote to it. fsDefault stays intact for ToArray below.
             fsDefault.Position = 0
             fsDefault.CopyTo(fsNew)
-            projectDetails = Intelledox.Controller.ProjectController.GetProjectNames(fsNew)
+            Dim projectDetails = Intelledox.Controller.ProjectController.GetProjectNames(fsNew)
 
             ' Every project in the package gets a fresh GUID. The selected project's GUID becomes
             ' newProjectGuid; if none matches, the random GUID from above remains.
